@@ -1,7 +1,7 @@
 Module MdlLangInterface
 
 	Dim LangChoice As String
-	Dim LangChoiceInterface As String
+	Public LangChoiceInterface As String
 	Dim LangChoiceQuiz As String
 
 	''' <summary>
