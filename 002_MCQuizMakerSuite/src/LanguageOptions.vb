@@ -173,7 +173,7 @@ Public Class LanguageOptions
         LanguageOptionsButton3.Text = NewText
         NewText = InterfaceChange("LanguageOptionsButton4.Text", NewText)
         LanguageOptionsButton4.Text = NewText
-        NewText = InterfaceChange("LanguageOptionsButton2.Text", NewText)
+        NewText = InterfaceChange("LanguageOptionsButton6.Text", NewText)
         LanguageOptionsButton6.Text = NewText
 
         NewText = InterfaceChange("LOTitle.Text", NewText)
