@@ -15,12 +15,12 @@ Public Class SoundTests
     <Fact>
     Public Sub LoadFileChooseAnAnswerAndOKStoresTheSound()
         Dim frm = Opened()
-        Dim folderShown As String = Nothing
+        Dim shown As New List(Of String)
         Answering(Of Form)(Sub(dialog)
-                               folderShown = dialog.Text
+                               shown.AddRange({dialog.Text, FilterOf(dialog), dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType().Name = "DirComboBox").Text})
                                Choose(dialog, Projects("Resources", "Sounds", "bonus.wav"))
                            End Sub, Sub() frm.BtnFile.PerformClick())
-        Assert.Equal("Open sound file", folderShown)
+        Assert.Equal({"Open sound file", "Wave Files (*.wav)", "Sounds"}, shown)
         Assert.Equal(Projects("Resources", "Sounds", "bonus.wav"), frm.TxtFile.Text)
 
         frm.SoundRadioButton1.PerformClick()
