@@ -1,5 +1,3 @@
-Imports System.Xml
-
 ''' <summary>
 ''' The translation editor: shows the entries (key and text) of the language file xmlFileName,
 ''' whose language xmlLanguage names, and Save writes the changed texts back to that file.

@@ -1,5 +1,3 @@
-Imports System.Resources
-
 ''' <summary>
 ''' State shared by the screens and modules: the folders, the open quiz, the save and preview
 ''' choices, the interface strings and the answers of the message forms.
@@ -9,7 +7,7 @@ Module mdlGlobals
     Public UserProjectsFolder As String
     Public CommonApplicationFolder As String
     Public UserTempFolder As String
-    Public ResourcesManager As ResXResourceSet
+    Public ResourcesManager As System.Resources.ResXResourceSet
     Public MCQuizObj As New MCQuiz
     ''' <summary>
     ''' The same open quiz as MCQuizObj.
@@ -48,7 +46,7 @@ Module mdlGlobals
     Public Sub PrepareRun()
         FirstorNewRun()
         mustBeThereFiles()
-        ResourcesManager = New ResXResourceSet(CommonApplicationFolder & "\Tornenor\language\" & GetLangChoiceInterface() & "\Resource.xml")
+        ResourcesManager = New System.Resources.ResXResourceSet(CommonApplicationFolder & "\Tornenor\language\" & GetLangChoiceInterface() & "\Resource.xml")
         RetrieveEntries("", "", "")
     End Sub
 

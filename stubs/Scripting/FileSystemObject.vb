@@ -1,8 +1,6 @@
 ' Stand-in for the Windows Scripting Runtime (COM, Scripting.FileSystemObject), which this
 ' machine can't have. Only the members the program calls, done through System.IO; both "\" and
 ' "/" are taken as separators.
-Imports System.IO
-
 Namespace Scripting
 
     Public Class FileSystemObject
@@ -19,9 +17,9 @@ Namespace Scripting
             Return Directory.Exists(Local(FolderSpec))
         End Function
 
-        Public Function CreateFolder(ByVal Path As String) As String
-            Return Directory.CreateDirectory(Local(Path)).FullName
-        End Function
+        Public Sub CreateFolder(ByVal Path As String)
+            Directory.CreateDirectory(Local(Path))
+        End Sub
 
         Public Sub DeleteFile(ByVal FileSpec As String, Optional ByVal Force As Boolean = False)
             File.Delete(Local(FileSpec))
