@@ -134,6 +134,11 @@ Public Class FileAccessTests
 
         Dim image = GetImageFromFile(picture)
         Assert.Equal(New Size(3, 2), image.Size)
+        Using missing = Image.FromStream(New MemoryStream(File.ReadAllBytes(Projects("Resources", "Images", "missing.gif"))))
+            Using fallback = GetImageFromFile(Path.Combine(Root, "absent.png"))
+                Assert.Equal(missing.Size, fallback.Size)
+            End Using
+        End Using
         File.Open(picture, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
         Assert.True(IsFileOpen(picture))
 

@@ -4,14 +4,6 @@ Public Class SetupTests
         TestSetup.Ready()
     End Sub
 
-    ''' <summary>
-    ''' Whether a file of that name was written under Root: in its folder, or beside it where Mono
-    ''' takes a backslash path literally.
-    ''' </summary>
-    Private Function Written(ByVal name As String) As Boolean
-        Return Directory.GetFiles(Root, "*", SearchOption.AllDirectories).Any(Function(f) f.EndsWith(name))
-    End Function
-
     <Fact>
     Public Sub FirstRunFillsNewFoldersAndLeavesExistingOnes()
         UserProjectsFolder = Path.Combine(Root, "first run")
@@ -40,16 +32,20 @@ Public Class SetupTests
     <Fact>
     Public Sub MustBeThereFilesRestoresTheInterfaceStringsAndBackgroundsGoByName()
         File.Delete(Common("Tornenor", "language", "en", "Resource.xml"))
+        File.Delete(Projects("Resources", "Images", "missing.gif"))
+        File.WriteAllText(Projects("Resources", "Images", "correct.gif"), "mine")
 
         mustBeThereFiles()
 
-        Assert.True(Directory.Exists(Projects("Resources", "Images")))
+        Assert.True(File.Exists(Projects("Resources", "Images", "missing.gif")))
+        Assert.Equal("mine", File.ReadAllText(Projects("Resources", "Images", "correct.gif")))
+        Assert.DoesNotContain(Directory.GetFiles(Root, "*", SearchOption.AllDirectories), Function(f) Path.GetFileName(f).Contains("\"))
         Assert.Equal(Shipped("language", "en", "Resource.xml"), File.ReadAllText(Common("Tornenor", "language", "en", "Resource.xml")))
 
         TransferResourceFile("Resources/Images/bkground777.gif")
         TransferResourceFile("Resources/Images/landscape777.gif")
-        Assert.True(Written("bkground777.gif"))
-        Assert.False(Written("landscape777.gif"))
+        Assert.True(File.Exists(Projects("Resources", "Images", "bkground777.gif")))
+        Assert.False(File.Exists(Projects("Resources", "Images", "landscape777.gif")))
     End Sub
 
     <Fact>

@@ -1425,7 +1425,7 @@ L1:
         ' case-sensitive, so "Bkground" saves nothing.
         If InStr(fName, "bkground") Then
             Try
-                bm.Save(UserProjectsFolder & "\Resources\Images\" & fName)
+                bm.Save(UserProjectsFolder & "/Resources/Images/" & fName)
             Catch
             End Try
         End If
@@ -1446,7 +1446,7 @@ L1:
             Dim bm As Bitmap
             bm = My.Resources.correct
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\correct.gif")
+            "/Resources/Images/correct.gif")
         End If
 
         If Not My.Computer.FileSystem.FileExists( _
@@ -1454,70 +1454,70 @@ L1:
             Dim bm As Bitmap
             bm = My.Resources.incorrect
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\incorrect.gif")
+            "/Resources/Images/incorrect.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\arrow1.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.arrow1
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\arrow1.gif")
+            "/Resources/Images/arrow1.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\answer.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.answer
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\answer.gif")
+            "/Resources/Images/answer.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\f.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.f
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\f.gif")
+            "/Resources/Images/f.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\info.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.info
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\info.gif")
+            "/Resources/Images/info.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\missing.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.missing
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\missing.gif")
+            "/Resources/Images/missing.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\scroller_up.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.scroller_up
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\scroller_up.gif")
+            "/Resources/Images/scroller_up.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\scroller_up_button.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.scroller_up_button
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\scroller_up_button.gif")
+            "/Resources/Images/scroller_up_button.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\scroller_down.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.scroller_down
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\scroller_down.gif")
+            "/Resources/Images/scroller_down.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\scroller_down_button.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.scroller_down_button
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\scroller_down_button.gif")
+            "/Resources/Images/scroller_down_button.gif")
         End If
 
         If Not My.Computer.FileSystem.FileExists( _
@@ -1526,245 +1526,245 @@ UserProjectsFolder & "\Resources\Images\malta.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.malta
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\malta.gif")
+            "/Resources/Images/malta.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\mexico.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.mexico
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\mexico.gif")
+            "/Resources/Images/mexico.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\monaco.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.monaco
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\monaco.gif")
+            "/Resources/Images/monaco.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\nepal.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.nepal
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\nepal.gif")
+            "/Resources/Images/nepal.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\newzeal.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.newzeal
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\newzeal.gif")
+            "/Resources/Images/newzeal.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\norway.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.norway
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\norway.gif")
+            "/Resources/Images/norway.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\portugal.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.portugal
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\portugal.gif")
+            "/Resources/Images/portugal.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\russia.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.russia
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\russia.gif")
+            "/Resources/Images/russia.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\safrica.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.safrica
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\safrica.gif")
+            "/Resources/Images/safrica.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\seychell.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.seychell
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\seychell.gif")
+            "/Resources/Images/seychell.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\tunisia.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.tunisia
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\tunisia.gif")
+            "/Resources/Images/tunisia.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\un.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.un
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\un.gif")
+            "/Resources/Images/un.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\vatican.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.vatican
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\vatican.gif")
+            "/Resources/Images/vatican.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\vietnam.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.vietnam
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\vietnam.gif")
+            "/Resources/Images/vietnam.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\zimbabwe.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.zimbabwe
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\zimbabwe.gif")
+            "/Resources/Images/zimbabwe.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\img6.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.img6
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\img6.gif")
+            "/Resources/Images/img6.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\1a.gif") Then
             Dim bm As Bitmap
             bm = My.Resources._1a
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\1a.gif")
+            "/Resources/Images/1a.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\2a.gif") Then
             Dim bm As Bitmap
             bm = My.Resources._2a
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\2a.gif")
+            "/Resources/Images/2a.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\3a.gif") Then
             Dim bm As Bitmap
             bm = My.Resources._3a
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\3a.gif")
+            "/Resources/Images/3a.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\bulb.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.bulb
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\bulb.gif")
+            "/Resources/Images/bulb.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\money2.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.money2
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\money2.gif")
+            "/Resources/Images/money2.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\p1.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.p1
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\p1.gif")
+            "/Resources/Images/p1.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\p2.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.p2
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\p2.gif")
+            "/Resources/Images/p2.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\p3.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.p3
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\p3.gif")
+            "/Resources/Images/p3.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\p4.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.p4
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\p4.gif")
+            "/Resources/Images/p4.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\p5.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.p5
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\p5.gif")
+            "/Resources/Images/p5.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\play1.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.play1
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\play1.gif")
+            "/Resources/Images/play1.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\play2.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.play2
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\play2.gif")
+            "/Resources/Images/play2.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\quest.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.quest
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\quest.gif")
+            "/Resources/Images/quest.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w1.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w1
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w1.gif")
+            "/Resources/Images/w1.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w2.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w2
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w2.gif")
+            "/Resources/Images/w2.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w3.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w3
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w3.gif")
+            "/Resources/Images/w3.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w4.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w4
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w4.gif")
+            "/Resources/Images/w4.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w5.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w5
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w5.gif")
+            "/Resources/Images/w5.gif")
         End If
         If Not My.Computer.FileSystem.FileExists( _
 UserProjectsFolder & "\Resources\Images\w6.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.w6
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\w6.gif")
+            "/Resources/Images/w6.gif")
         End If
         ' bkground1.gif is the only background restored here; the others come only from
         ' FirstorNewRun.
@@ -1773,7 +1773,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
             Dim bm As Bitmap
             bm = My.Resources.bkground1
             bm.Save(UserProjectsFolder & _
-            "\Resources\Images\bkground1.gif")
+            "/Resources/Images/bkground1.gif")
         End If
         ' Copies from the installed QuizResources folder, not from the embedded resource. The
         ' shared language folders are not created here, so if they are missing the copy fails and
@@ -2152,7 +2152,7 @@ L0:
             sFile = UserProjectsFolder & _
             "\Resources\Images\missing.gif"
             Return System.Drawing.Image.FromFile(UserProjectsFolder & _
-            "\Resources\Images\missing.gif")
+            "/Resources/Images/missing.gif")
 
         End If
 
@@ -2164,7 +2164,7 @@ L0:
             sFile = UserProjectsFolder & _
             "\Resources\Images\missing.gif"
             Return System.Drawing.Image.FromFile(UserProjectsFolder & _
-            "\Resources\Images\missing.gif")
+            "/Resources/Images/missing.gif")
         End If
 
         'open the file specified using a filestream

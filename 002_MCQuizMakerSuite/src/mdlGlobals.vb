@@ -33,7 +33,7 @@ Module mdlGlobals
         If My.Settings.UserCustomProjectsFolder Then
             UserProjectsFolder = My.Settings.UserProjectsFolder
         Else
-            UserProjectsFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Multiple Choice Projects"
+            UserProjectsFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/Multiple Choice Projects"
         End If
         CommonApplicationFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
         UserTempFolder = UserProjectsFolder & "\Resources\Temp"
