@@ -99,7 +99,7 @@ Public Class FileAccessTests
                                    DirectCast(shown, MessageFormOK).Button1.PerformClick()
                                    Return
                                End If
-                               offered.Add(shown.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox)).Text)
+                               offered.Add(BoxesOf(shown).Last().Text)
                                filters.Add(FilterOf(shown))
                                Choose(shown, If(offered.Count = 1, Projects("Templates", "Quiz.MCQuiz"), Projects("Quiz.MCQuiz")))
                            End Sub,

@@ -93,21 +93,27 @@ Friend Module TestSetup
     ''' Types a path into a file dialog and presses Open or Save, or Cancel when path is Nothing.
     ''' </summary>
     Friend Sub Choose(ByVal dialog As Form, ByVal path As String)
-        Dim boxes = dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
         Dim buttons = dialog.Controls.OfType(Of Button)()
         If path Is Nothing Then
             buttons.First(Function(b) b.Text = "Cancel").PerformClick()
             Return
         End If
-        boxes.Last().Text = path
+        BoxesOf(dialog).Last().Text = path
         buttons.First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' The plain combo boxes of a file dialog: its filter first, its file name last.
+    ''' </summary>
+    Friend Function BoxesOf(ByVal dialog As Form) As IEnumerable(Of ComboBox)
+        Return dialog.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox))
+    End Function
 
     ''' <summary>
     ''' The filter a file dialog shows first.
     ''' </summary>
     Friend Function FilterOf(ByVal dialog As Form) As String
-        Return dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox)).Text
+        Return BoxesOf(dialog).First().Text
     End Function
 
 End Module
