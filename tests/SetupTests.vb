@@ -16,10 +16,10 @@ Public Class SetupTests
         Assert.True(File.Exists(Projects("Resources", "Database", "mc.mdb")))
         Assert.Equal(10, Directory.GetFiles(Projects("Templates")).Length)
         Assert.True(Directory.Exists(Projects("Resources", "MyEBook", "AddFiles")))
-        For Each code In {"en", "bg", "de", "el", "nl", "pt", "cs"}
+        For Each code In {"en", "bg", "de", "el", "es", "nl", "pt", "cs"}
             Assert.True(File.Exists(Common("Tornenor", "language", code, "QResource.xml")), code)
         Next
-        Assert.True(File.Exists(Common("Tornenor", "language", "de", "Resource.xml")))
+        Assert.Equal(Shipped("language", "de", "Resource.xml"), File.ReadAllText(Common("Tornenor", "language", "de", "Resource.xml")))
         Assert.Equal(3, Directory.GetFiles(Common("Tornenor", "List"), "*.mc").Length)
 
         File.Delete(Projects("Prepositions.MCQUIZ"))
@@ -58,8 +58,9 @@ Public Class SetupTests
         UpdateLanguageFiles()
 
         Assert.False(Directory.Exists(Path.GetDirectoryName(added)))
-        Assert.Equal(Shipped("language", "en", "QResource.xml") & ChrW(0), File.ReadAllText(Common("Tornenor", "language", "en", "QResource.xml")))
+        Assert.Equal(Shipped("language", "en", "QResource.xml"), File.ReadAllText(Common("Tornenor", "language", "en", "QResource.xml")))
         Assert.True(File.Exists(Common("Tornenor", "language", "en", "Resource.xml")))
+        Assert.True(File.Exists(Common("Tornenor", "language", "es", "QResource.xml")))
     End Sub
 
     <Fact>

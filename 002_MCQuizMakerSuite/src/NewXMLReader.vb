@@ -13,8 +13,7 @@ Public Class NewXMLReader
         Button1.Text = ResourcesManager.GetString("btnXMLSave.Text")
         Button2.Text = ResourcesManager.GetString("btnCancel1.Text")
 
-        ' The files that setup extracts end with a zero byte, which the XML parser refuses.
-        xmlDoc.LoadXml(IO.File.ReadAllText(xmlFileName).TrimEnd(ChrW(0)))
+        xmlDoc.LoadXml(IO.File.ReadAllText(xmlFileName))
         For Each entry As XmlNode In xmlDoc.SelectNodes("/root/data")
             DataGridView1.Rows.Add(entry.Attributes("name").Value, entry.SelectSingleNode("value").InnerText)
         Next

@@ -499,7 +499,7 @@ Module mdlFileAccess
 
         Try
             cuckoo = My.Resources.cuckoo
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             sw = New FileStream(UserProjectsFolder & "\Resources\Sounds\cuckoo.wav", FileMode.Create)
             With sw
@@ -512,7 +512,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.bonus
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             sw = New FileStream(UserProjectsFolder & "\Resources\Sounds\bonus.wav", FileMode.Create)
             With sw
@@ -527,7 +527,7 @@ Module mdlFileAccess
         ' FirstorNewRun and skips everything after it, including the templates and the language
         ' files.
         cuckoo = My.Resources.camera
-        ReDim b(CInt(cuckoo.Length))
+        ReDim b(CInt(cuckoo.Length) - 1)
         cuckoo.Read(b, 0, Int((cuckoo.Length)))
         Dim sw2 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\camera.wav", FileMode.Create)
         With sw2
@@ -538,7 +538,7 @@ Module mdlFileAccess
         sw2 = Nothing
         Try
             cuckoo = My.Resources.car
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw3 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\car.wav", FileMode.Create)
             With sw3
@@ -551,7 +551,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.cash
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw4 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\cash.wav", FileMode.Create)
             With sw4
@@ -564,7 +564,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.cavalry
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw5 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\cavalry.wav", FileMode.Create)
             With sw5
@@ -577,7 +577,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.chimes
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw6 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\chimes.wav", FileMode.Create)
             With sw6
@@ -590,7 +590,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.creak
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw7 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\creak.wav", FileMode.Create)
             With sw7
@@ -603,7 +603,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.ding
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw8 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\ding.wav", FileMode.Create)
             With sw8
@@ -616,7 +616,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.doorbell
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw9 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\doorbell.wav", FileMode.Create)
             With sw9
@@ -629,7 +629,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.drive
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw10 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\drive.wav", FileMode.Create)
             With sw10
@@ -642,7 +642,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.doorbell
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw11 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\doorbell.wav", FileMode.Create)
             With sw11
@@ -655,7 +655,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.drum
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw12 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\drum.wav", FileMode.Create)
             With sw12
@@ -668,7 +668,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources._end
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw13 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\end.wav", FileMode.Create)
             With sw13
@@ -681,7 +681,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.evilaff
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw14 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\evilaff.wav", FileMode.Create)
             With sw14
@@ -694,7 +694,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.explode
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw15 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\explode.wav", FileMode.Create)
             With sw15
@@ -707,7 +707,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.glass
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw16 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\glass.wav", FileMode.Create)
             With sw16
@@ -720,7 +720,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.gong
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw17 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\gong.wav", FileMode.Create)
             With sw17
@@ -733,7 +733,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.good
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw18 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\good.wav", FileMode.Create)
             With sw18
@@ -746,7 +746,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.gun
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw19 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\gun.wav", FileMode.Create)
             With sw19
@@ -759,7 +759,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.kiss
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw20 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\kiss.wav", FileMode.Create)
             With sw20
@@ -772,7 +772,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.luja
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw21 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\luja.wav", FileMode.Create)
             With sw21
@@ -785,7 +785,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.magun
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw22 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\magun.wav", FileMode.Create)
             With sw22
@@ -798,7 +798,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.moo
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw23 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\moo.wav", FileMode.Create)
             With sw23
@@ -811,7 +811,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.no
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw24 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\no.wav", FileMode.Create)
             With sw24
@@ -824,7 +824,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.phone
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw25 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\phone.wav", FileMode.Create)
             With sw25
@@ -837,7 +837,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.ringout
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw26 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\ringout.wav", FileMode.Create)
             With sw26
@@ -850,7 +850,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.scream
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw27 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\scream.wav", FileMode.Create)
             With sw27
@@ -863,7 +863,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.sheep
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw28 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\sheep.wav", FileMode.Create)
             With sw28
@@ -876,7 +876,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.snore
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw29 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\snore.wav", FileMode.Create)
             With sw29
@@ -889,7 +889,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.tt
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw30 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\tt.wav", FileMode.Create)
             With sw30
@@ -902,7 +902,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.whoosh
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw31 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\whoosh.wav", FileMode.Create)
             With sw31
@@ -915,7 +915,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.wow
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw32 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\wow.wav", FileMode.Create)
             With sw32
@@ -928,7 +928,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.zish
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw33 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\zish.wav", FileMode.Create)
             With sw33
@@ -942,7 +942,7 @@ Module mdlFileAccess
         Try
             ' Sample quizzes go to the root of UserProjectsFolder, not to Resources.
             cuckoo = My.Resources.Days
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw36 As FileStream = New FileStream(UserProjectsFolder & "\Days of the Week.MCQUIZ", FileMode.Create)
             With sw36
@@ -955,7 +955,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.Flags
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw37 As FileStream = New FileStream(UserProjectsFolder & "\Flags of the World.MCQUIZ", FileMode.Create)
             With sw37
@@ -968,7 +968,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.Prepositions
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw38 As FileStream = New FileStream(UserProjectsFolder & "\Prepositions.MCQUIZ", FileMode.Create)
             With sw38
@@ -981,7 +981,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.Bible
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw39 As FileStream = New FileStream(UserProjectsFolder & "\The Bible.MCQUIZ", FileMode.Create)
             With sw39
@@ -994,7 +994,7 @@ Module mdlFileAccess
         End Try
         Try
             cuckoo = My.Resources.JamesBond
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw40 As FileStream = New FileStream(UserProjectsFolder & "\James Bond.MCQUIZ", FileMode.Create)
             With sw40
@@ -1013,7 +1013,7 @@ Module mdlFileAccess
         sSfiles = System.IO.Directory.GetFiles(Application.StartupPath & "\QuizResources")
         Try
             cuckoo = My.Resources.mc
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw35 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Database\mc.mdb", FileMode.Create)
             With sw35
@@ -1095,6 +1095,7 @@ L0:
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\bg")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\de")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\el")
+                FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\es")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\nl")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\pt")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\cs")
@@ -1104,13 +1105,14 @@ L0:
             End If
         Catch
             Try
-                If Not My.Computer.FileSystem.DirectoryExists(UserProjectsFolder) Then
+                If Not My.Computer.FileSystem.DirectoryExists(CommonApplicationFolder & "\Tornenor") Then
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\en")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\bg")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\de")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\el")
+                    My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\es")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\nl")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\pt")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\cs")
@@ -1127,7 +1129,7 @@ L0:
         ' FileMode.Create overwrites any file already there.
         Try
             cuckoo = My.Resources.QResourceen
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw41 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\QResource.xml", FileMode.Create)
@@ -1141,7 +1143,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.Resourceen
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw42 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\Resource.xml", FileMode.Create)
@@ -1155,7 +1157,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcede
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw43 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\QResource.xml", FileMode.Create)
@@ -1169,7 +1171,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.Resourcede
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw44 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\Resource.xml", FileMode.Create)
@@ -1183,7 +1185,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcebg
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw45 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\bg\QResource.xml", FileMode.Create)
@@ -1197,7 +1199,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourceel
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw46 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\el\QResource.xml", FileMode.Create)
@@ -1211,7 +1213,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcees
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw47 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\es\QResource.xml", FileMode.Create)
@@ -1225,7 +1227,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcenl
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw48 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\nl\QResource.xml", FileMode.Create)
@@ -1239,7 +1241,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcept
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw49 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\pt\QResource.xml", FileMode.Create)
@@ -1253,7 +1255,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QResourcecs
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw482 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\cs\QResource.xml", FileMode.Create)
@@ -1268,7 +1270,7 @@ L0:
         ' The .mc list files are copied byte for byte like the XML files.
         Try
             cuckoo = My.Resources.CorrectAnswer
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw50 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\CorrectAnswer.mc", FileMode.Create)
@@ -1282,7 +1284,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.QuizTypeNames1
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw51 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\QuizTypeNames.mc", FileMode.Create)
@@ -1296,7 +1298,7 @@ L0:
         End Try
         Try
             cuckoo = My.Resources.Reserve2
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw52 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\Reserve2.mc", FileMode.Create)
@@ -1791,7 +1793,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End If
     End Function
     ''' <summary>
-    ''' Keeps only the file-name part and removes \ / : * ? &lt; &gt; |. For example
+    ''' Keeps only the file-name part and removes \ / : * ? " &lt; &gt; |. For example
     ''' "Quiz&lt;1&gt;?.MCQuiz" becomes "Quiz1.MCQuiz". An empty input gives an empty result.
     ''' </summary>
     Private Function FileNameCheck(ByVal fileName As String) As String
@@ -1808,7 +1810,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         FileNameCheck = Replace(FileNameCheck, "*", "")
         FileNameCheck = Replace(FileNameCheck, "?", "")
         FileNameCheck = Replace(FileNameCheck, "<", "")
-        FileNameCheck = Replace(FileNameCheck, "\", "")
+        FileNameCheck = Replace(FileNameCheck, """", "")
         FileNameCheck = Replace(FileNameCheck, ">", "")
         FileNameCheck = Replace(FileNameCheck, "|", "")
     End Function
@@ -1861,6 +1863,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\bg")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\de")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\el")
+                FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\es")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\nl")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\pt")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\cs")
@@ -1872,13 +1875,14 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
             End If
         Catch
             Try
-                If Not My.Computer.FileSystem.DirectoryExists(UserProjectsFolder) Then
+                If Not My.Computer.FileSystem.DirectoryExists(CommonApplicationFolder & "\Tornenor") Then
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\en")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\bg")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\de")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\el")
+                    My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\es")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\nl")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\pt")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\cs")
@@ -1894,7 +1898,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
 
         Try
             cuckoo = My.Resources.QResourceen
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw41 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\QResource.xml", FileMode.Create)
@@ -1908,7 +1912,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.Resourceen
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw42 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\Resource.xml", FileMode.Create)
@@ -1922,7 +1926,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourcede
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw43 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\QResource.xml", FileMode.Create)
@@ -1936,7 +1940,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.Resourcede
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw44 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\Resource.xml", FileMode.Create)
@@ -1950,7 +1954,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourcebg
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw45 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\bg\QResource.xml", FileMode.Create)
@@ -1964,7 +1968,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourceel
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw46 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\el\QResource.xml", FileMode.Create)
@@ -1978,7 +1982,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourcees
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw47 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\es\QResource.xml", FileMode.Create)
@@ -1992,7 +1996,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourcenl
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw48 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\nl\QResource.xml", FileMode.Create)
@@ -2007,7 +2011,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Try
 
             cuckoo = My.Resources.QResourcept
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw49 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\pt\QResource.xml", FileMode.Create)
@@ -2021,7 +2025,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QResourcecs
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw482 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\cs\QResource.xml", FileMode.Create)
@@ -2035,7 +2039,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.CorrectAnswer
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw50 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\CorrectAnswer.mc", FileMode.Create)
@@ -2049,7 +2053,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.QuizTypeNames1
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw51 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\QuizTypeNames.mc", FileMode.Create)
@@ -2063,7 +2067,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
             cuckoo = My.Resources.Reserve2
-            ReDim b(CInt(cuckoo.Length))
+            ReDim b(CInt(cuckoo.Length) - 1)
             cuckoo.Read(b, 0, Int((cuckoo.Length)))
             Dim sw52 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\Reserve2.mc", FileMode.Create)
