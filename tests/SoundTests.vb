@@ -2,8 +2,8 @@ Public Class SoundTests
 
     Public Sub New()
         TestSetup.Ready()
-        MCQuizObj.SoundOne = ""
-        MCQuizObj.SoundTwo = ""
+        MCQuizObj.SoundOne = Nothing
+        MCQuizObj.SoundTwo = Nothing
     End Sub
 
     Private Function Opened() As FrmSound
@@ -68,6 +68,22 @@ Public Class SoundTests
 
         Assert.Equal("Resources/Sounds/car.wav", MCQuizObj.SoundOne)
         Assert.Equal("Resources/Sounds/car.wav", MCQuizObj.SoundTwo)
+    End Sub
+
+    <Fact>
+    Public Sub ANewSoundForOneAnswerKeepsTheOtherAnswersSound()
+        MCQuizObj.SoundOne = "Resources/Sounds/bonus.wav"
+        MCQuizObj.SoundTwo = "Resources/Sounds/car.wav"
+        Dim frm = Opened()
+
+        frm.TxtFile.Text = Projects("Resources", "Sounds", "cuckoo.wav")
+        frm.SoundRadioButton1.PerformClick()
+        frm.SoundRadioButton2.PerformClick()
+        Assert.Equal("bonus.wav", frm.Label1.Text)
+        frm.Button2.PerformClick()
+
+        Assert.Equal("Resources/Sounds/bonus.wav", MCQuizObj.SoundOne)
+        Assert.Equal("Resources/Sounds/cuckoo.wav", MCQuizObj.SoundTwo)
     End Sub
 
     <Fact>

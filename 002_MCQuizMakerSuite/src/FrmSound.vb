@@ -137,9 +137,9 @@ Public Class FrmSound
             Dim FileName As String
             FileName = ofd.FileName
             TxtFile.Text = FileName
-            ofd.Dispose()
 
         End If
+        ofd.Dispose()
 
     End Sub
 
@@ -259,13 +259,16 @@ Public Class FrmSound
 
     ''' <summary>
     ''' Bound to Click, not CheckedChanged, so the Checked assignments in Load do not run this
-    ''' handler or CheckIt.
+    ''' handler or CheckIt. The other answer shows, and keeps, the sound the quiz has for it.
     ''' </summary>
     Private Sub SoundRadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton1.Click
         Dim fso As New Scripting.FileSystemObject
         CheckIt()
+        ' CheckIt clears the choice when it refuses the file.
+        If SoundRadioButton1.Checked = False Then Exit Sub
         Label1.Visible = True
-        Label2.Visible = False
+        Label2.Text = fso.GetFileName(MCQuizObj.SoundTwo)
+        Label2.Visible = MCQuizObj.SoundTwo <> ""
         Label3.Visible = False
         Label1.Text = fso.GetFileName(TxtFile.Text)
         fso = Nothing
@@ -318,9 +321,11 @@ Public Class FrmSound
     Private Sub SoundRadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton2.Click
         Dim fso As New Scripting.FileSystemObject
         CheckIt()
+        If SoundRadioButton2.Checked = False Then Exit Sub
         Label3.Visible = False
         Label2.Visible = True
-        Label1.Visible = False
+        Label1.Text = fso.GetFileName(MCQuizObj.SoundOne)
+        Label1.Visible = MCQuizObj.SoundOne <> ""
         Label2.Text = fso.GetFileName(TxtFile.Text)
         fso = Nothing
     End Sub
@@ -329,6 +334,7 @@ Public Class FrmSound
         Dim fso As New Scripting.FileSystemObject
 
         CheckIt()
+        If SoundRadioButton3.Checked = False Then Exit Sub
 
         Label3.Visible = True
         Label2.Visible = False

@@ -1,12 +1,12 @@
 ' Stand-in for the Windows Scripting Runtime (COM, Scripting.FileSystemObject), which this
 ' machine can't have. Only the members the program calls, done through System.IO; both "\" and
-' "/" are taken as separators.
+' "/" are taken as separators, and Nothing is an empty path, as COM passes it.
 Namespace Scripting
 
     Public Class FileSystemObject
 
         Private Shared Function Local(ByVal path As String) As String
-            Return path.Replace("\"c, System.IO.Path.DirectorySeparatorChar).Replace("/"c, System.IO.Path.DirectorySeparatorChar)
+            Return If(path, "").Replace("\"c, System.IO.Path.DirectorySeparatorChar).Replace("/"c, System.IO.Path.DirectorySeparatorChar)
         End Function
 
         Public Function FileExists(ByVal FileSpec As String) As Boolean
