@@ -16,13 +16,17 @@ Public Class LanguageOptionsTests
 
     Private Function TextsOf(ByVal file As String) As List(Of String)
         Dim doc As New XmlDocument
-        doc.LoadXml(IO.File.ReadAllText(file).TrimEnd(ChrW(0)))
+        doc.LoadXml(IO.File.ReadAllText(file))
         Return doc.SelectNodes("/root/data/value").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToList()
     End Function
 
     <Fact>
     Public Sub OpenAnExistingTranslationAndSaveAChangedText()
-        Dim options = Opened(Nothing)
+        Dim options = Opened("de")
+        Assert.True(options.CheckedListBox1.GetItemChecked(options.CheckedListBox1.SelectedIndex))
+        ' Switching the names clears the list, which leaves no selection. Under .NET the clearing
+        ' raises SelectedIndexChanged; under Mono it does not, so the test clears the selection.
+        options.CheckedListBox1.SelectedIndex = -1
         Assert.Contains("Deutsch", options.CheckedListBox1.Items.Cast(Of String)())
         options.LanguageOptionsButton3.PerformClick()
         Assert.Contains("German", options.CheckedListBox1.Items.Cast(Of String)())

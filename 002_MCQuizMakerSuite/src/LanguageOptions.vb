@@ -188,11 +188,12 @@ Public Class LanguageOptions
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged
 
 
-        ' At most one language is checked, and the check mark follows the selection.
+        ' At most one language is checked, and the check mark follows the selection; with no
+        ' selection, as when the list is cleared, none is checked.
         For i = 0 To CheckedListBox1.Items.Count - 1
             CheckedListBox1.SetItemChecked(i, False)
         Next i
-        CheckedListBox1.SetItemChecked(CheckedListBox1.SelectedIndex, True)
+        If CheckedListBox1.SelectedIndex > -1 Then CheckedListBox1.SetItemChecked(CheckedListBox1.SelectedIndex, True)
 
 
     End Sub
@@ -260,7 +261,7 @@ Public Class LanguageOptions
         End If
 
 
-        objFileSystemObject.CreateFolder(CommonApplicationFolder & "\Tornenor\language\" & LangChosen)
+        My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\" & LangChosen)
 
         ' A missing translation starts as a copy of the built-in QEmergency template.
         EmergencyFile = My.Resources.QEmergency
