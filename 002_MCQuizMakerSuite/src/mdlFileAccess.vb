@@ -355,7 +355,7 @@ Module mdlFileAccess
     Public Function FirstorNewRun() As Boolean
         Dim FSO As New FileSystemObjectClass()
         Dim sFile As String
-        Dim cuckoo As IO.Stream
+        Dim resourceStream As IO.Stream
         Dim b() As Byte
         Dim sFileContent As String
 
@@ -493,14 +493,12 @@ Module mdlFileAccess
         Dim objFSInfo As System.IO.FileInfo
         Dim sSfiles() As String
 
-        cuckoo = My.Resources.cuckoo
-
         Dim sw As FileStream
 
         Try
-            cuckoo = My.Resources.cuckoo
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.cuckoo
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             sw = New FileStream(UserProjectsFolder & "\Resources\Sounds\cuckoo.wav", FileMode.Create)
             With sw
                 .Write(b, 0, b.Length)
@@ -511,9 +509,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.bonus
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.bonus
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             sw = New FileStream(UserProjectsFolder & "\Resources\Sounds\bonus.wav", FileMode.Create)
             With sw
                 .Write(b, 0, b.Length)
@@ -526,9 +524,9 @@ Module mdlFileAccess
         ' Unlike the other sounds, camera.wav is not inside a Try. A failure here leaves
         ' FirstorNewRun and skips everything after it, including the templates and the language
         ' files.
-        cuckoo = My.Resources.camera
-        ReDim b(CInt(cuckoo.Length) - 1)
-        cuckoo.Read(b, 0, Int((cuckoo.Length)))
+        resourceStream = My.Resources.camera
+        ReDim b(CInt(resourceStream.Length) - 1)
+        resourceStream.Read(b, 0, b.Length)
         Dim sw2 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\camera.wav", FileMode.Create)
         With sw2
             .Write(b, 0, b.Length)
@@ -537,9 +535,9 @@ Module mdlFileAccess
         End With
         sw2 = Nothing
         Try
-            cuckoo = My.Resources.car
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.car
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw3 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\car.wav", FileMode.Create)
             With sw3
                 .Write(b, 0, b.Length)
@@ -550,9 +548,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.cash
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.cash
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw4 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\cash.wav", FileMode.Create)
             With sw4
                 .Write(b, 0, b.Length)
@@ -563,9 +561,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.cavalry
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.cavalry
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw5 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\cavalry.wav", FileMode.Create)
             With sw5
                 .Write(b, 0, b.Length)
@@ -576,9 +574,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.chimes
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.chimes
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw6 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\chimes.wav", FileMode.Create)
             With sw6
                 .Write(b, 0, b.Length)
@@ -589,9 +587,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.creak
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.creak
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw7 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\creak.wav", FileMode.Create)
             With sw7
                 .Write(b, 0, b.Length)
@@ -602,9 +600,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.ding
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.ding
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw8 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\ding.wav", FileMode.Create)
             With sw8
                 .Write(b, 0, b.Length)
@@ -615,9 +613,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.doorbell
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.doorbell
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw9 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\doorbell.wav", FileMode.Create)
             With sw9
                 .Write(b, 0, b.Length)
@@ -628,9 +626,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.drive
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.drive
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw10 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\drive.wav", FileMode.Create)
             With sw10
                 .Write(b, 0, b.Length)
@@ -641,9 +639,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.doorbell
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.doorbell
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw11 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\doorbell.wav", FileMode.Create)
             With sw11
                 .Write(b, 0, b.Length)
@@ -654,9 +652,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.drum
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.drum
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw12 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\drum.wav", FileMode.Create)
             With sw12
                 .Write(b, 0, b.Length)
@@ -667,9 +665,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources._end
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources._end
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw13 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\end.wav", FileMode.Create)
             With sw13
                 .Write(b, 0, b.Length)
@@ -680,9 +678,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.evilaff
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.evilaff
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw14 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\evilaff.wav", FileMode.Create)
             With sw14
                 .Write(b, 0, b.Length)
@@ -693,9 +691,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.explode
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.explode
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw15 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\explode.wav", FileMode.Create)
             With sw15
                 .Write(b, 0, b.Length)
@@ -706,9 +704,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.glass
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.glass
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw16 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\glass.wav", FileMode.Create)
             With sw16
                 .Write(b, 0, b.Length)
@@ -719,9 +717,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.gong
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.gong
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw17 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\gong.wav", FileMode.Create)
             With sw17
                 .Write(b, 0, b.Length)
@@ -732,9 +730,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.good
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.good
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw18 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\good.wav", FileMode.Create)
             With sw18
                 .Write(b, 0, b.Length)
@@ -745,9 +743,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.gun
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.gun
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw19 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\gun.wav", FileMode.Create)
             With sw19
                 .Write(b, 0, b.Length)
@@ -758,9 +756,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.kiss
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.kiss
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw20 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\kiss.wav", FileMode.Create)
             With sw20
                 .Write(b, 0, b.Length)
@@ -771,9 +769,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.luja
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.luja
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw21 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\luja.wav", FileMode.Create)
             With sw21
                 .Write(b, 0, b.Length)
@@ -784,9 +782,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.magun
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.magun
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw22 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\magun.wav", FileMode.Create)
             With sw22
                 .Write(b, 0, b.Length)
@@ -797,9 +795,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.moo
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.moo
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw23 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\moo.wav", FileMode.Create)
             With sw23
                 .Write(b, 0, b.Length)
@@ -810,9 +808,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.no
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.no
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw24 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\no.wav", FileMode.Create)
             With sw24
                 .Write(b, 0, b.Length)
@@ -823,9 +821,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.phone
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.phone
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw25 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\phone.wav", FileMode.Create)
             With sw25
                 .Write(b, 0, b.Length)
@@ -836,9 +834,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.ringout
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.ringout
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw26 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\ringout.wav", FileMode.Create)
             With sw26
                 .Write(b, 0, b.Length)
@@ -849,9 +847,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.scream
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.scream
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw27 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\scream.wav", FileMode.Create)
             With sw27
                 .Write(b, 0, b.Length)
@@ -862,9 +860,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.sheep
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.sheep
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw28 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\sheep.wav", FileMode.Create)
             With sw28
                 .Write(b, 0, b.Length)
@@ -875,9 +873,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.snore
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.snore
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw29 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\snore.wav", FileMode.Create)
             With sw29
                 .Write(b, 0, b.Length)
@@ -888,9 +886,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.tt
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.tt
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw30 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\tt.wav", FileMode.Create)
             With sw30
                 .Write(b, 0, b.Length)
@@ -901,9 +899,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.whoosh
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.whoosh
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw31 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\whoosh.wav", FileMode.Create)
             With sw31
                 .Write(b, 0, b.Length)
@@ -914,9 +912,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.wow
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.wow
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw32 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\wow.wav", FileMode.Create)
             With sw32
                 .Write(b, 0, b.Length)
@@ -927,9 +925,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.zish
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.zish
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw33 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Sounds\zish.wav", FileMode.Create)
             With sw33
                 .Write(b, 0, b.Length)
@@ -941,9 +939,9 @@ Module mdlFileAccess
         End Try
         Try
             ' Sample quizzes go to the root of UserProjectsFolder, not to Resources.
-            cuckoo = My.Resources.Days
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Days
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw36 As FileStream = New FileStream(UserProjectsFolder & "\Days of the Week.MCQUIZ", FileMode.Create)
             With sw36
                 .Write(b, 0, b.Length)
@@ -954,9 +952,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Flags
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Flags
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw37 As FileStream = New FileStream(UserProjectsFolder & "\Flags of the World.MCQUIZ", FileMode.Create)
             With sw37
                 .Write(b, 0, b.Length)
@@ -967,9 +965,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Prepositions
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Prepositions
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw38 As FileStream = New FileStream(UserProjectsFolder & "\Prepositions.MCQUIZ", FileMode.Create)
             With sw38
                 .Write(b, 0, b.Length)
@@ -980,9 +978,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Bible
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Bible
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw39 As FileStream = New FileStream(UserProjectsFolder & "\The Bible.MCQUIZ", FileMode.Create)
             With sw39
                 .Write(b, 0, b.Length)
@@ -993,9 +991,9 @@ Module mdlFileAccess
         Catch
         End Try
         Try
-            cuckoo = My.Resources.JamesBond
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.JamesBond
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw40 As FileStream = New FileStream(UserProjectsFolder & "\James Bond.MCQUIZ", FileMode.Create)
             With sw40
                 .Write(b, 0, b.Length)
@@ -1012,9 +1010,9 @@ Module mdlFileAccess
         ' setup to finish.
         sSfiles = System.IO.Directory.GetFiles(Application.StartupPath & "\QuizResources")
         Try
-            cuckoo = My.Resources.mc
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.mc
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw35 As FileStream = New FileStream(UserProjectsFolder & "\Resources\Database\mc.mdb", FileMode.Create)
             With sw35
                 .Write(b, 0, b.Length)
@@ -1128,9 +1126,9 @@ L0:
         ' Each file is written in its own Try, so one failed extraction does not stop the rest.
         ' FileMode.Create overwrites any file already there.
         Try
-            cuckoo = My.Resources.QResourceen
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourceen
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw41 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\QResource.xml", FileMode.Create)
             With sw41
@@ -1142,9 +1140,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Resourceen
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Resourceen
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw42 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\Resource.xml", FileMode.Create)
             With sw42
@@ -1156,9 +1154,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcede
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcede
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw43 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\QResource.xml", FileMode.Create)
             With sw43
@@ -1170,9 +1168,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Resourcede
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Resourcede
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw44 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\Resource.xml", FileMode.Create)
             With sw44
@@ -1184,9 +1182,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcebg
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcebg
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw45 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\bg\QResource.xml", FileMode.Create)
             With sw45
@@ -1198,9 +1196,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourceel
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourceel
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw46 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\el\QResource.xml", FileMode.Create)
             With sw46
@@ -1212,9 +1210,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcees
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcees
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw47 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\es\QResource.xml", FileMode.Create)
             With sw47
@@ -1226,9 +1224,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcenl
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcenl
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw48 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\nl\QResource.xml", FileMode.Create)
             With sw48
@@ -1240,9 +1238,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcept
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcept
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw49 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\pt\QResource.xml", FileMode.Create)
             With sw49
@@ -1254,9 +1252,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcecs
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcecs
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw482 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\cs\QResource.xml", FileMode.Create)
             With sw482
@@ -1269,9 +1267,9 @@ L0:
         End Try
         ' The .mc list files are copied byte for byte like the XML files.
         Try
-            cuckoo = My.Resources.CorrectAnswer
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.CorrectAnswer
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw50 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\CorrectAnswer.mc", FileMode.Create)
             With sw50
@@ -1283,9 +1281,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QuizTypeNames1
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QuizTypeNames1
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw51 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\QuizTypeNames.mc", FileMode.Create)
             With sw51
@@ -1297,9 +1295,9 @@ L0:
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Reserve2
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Reserve2
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw52 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\Reserve2.mc", FileMode.Create)
             With sw52
@@ -1852,8 +1850,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
             FSO.DeleteFolder(CommonApplicationFolder & "\Tornenor", True)
         End If
 
-        Dim cuckoo As IO.Stream
-        cuckoo = My.Resources.cuckoo
+        Dim resourceStream As IO.Stream
 
         Try
             If Not FSO.FolderExists(CommonApplicationFolder & "\Tornenor") Then
@@ -1897,9 +1894,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
 
         Try
-            cuckoo = My.Resources.QResourceen
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourceen
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw41 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\QResource.xml", FileMode.Create)
             With sw41
@@ -1911,9 +1908,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Resourceen
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Resourceen
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw42 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\en\Resource.xml", FileMode.Create)
             With sw42
@@ -1925,9 +1922,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcede
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcede
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw43 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\QResource.xml", FileMode.Create)
             With sw43
@@ -1939,9 +1936,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Resourcede
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Resourcede
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw44 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\de\Resource.xml", FileMode.Create)
             With sw44
@@ -1953,9 +1950,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcebg
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcebg
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw45 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\bg\QResource.xml", FileMode.Create)
             With sw45
@@ -1967,9 +1964,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourceel
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourceel
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw46 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\el\QResource.xml", FileMode.Create)
             With sw46
@@ -1981,9 +1978,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcees
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcees
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw47 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\es\QResource.xml", FileMode.Create)
             With sw47
@@ -1995,9 +1992,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcenl
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcenl
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw48 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\nl\QResource.xml", FileMode.Create)
             With sw48
@@ -2010,9 +2007,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         End Try
         Try
 
-            cuckoo = My.Resources.QResourcept
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcept
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw49 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\pt\QResource.xml", FileMode.Create)
             With sw49
@@ -2024,9 +2021,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QResourcecs
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QResourcecs
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw482 As FileStream = New FileStream( _
             CommonApplicationFolder & "\Tornenor\language\cs\QResource.xml", FileMode.Create)
             With sw482
@@ -2038,9 +2035,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.CorrectAnswer
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.CorrectAnswer
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw50 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\CorrectAnswer.mc", FileMode.Create)
             With sw50
@@ -2052,9 +2049,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.QuizTypeNames1
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.QuizTypeNames1
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw51 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\QuizTypeNames.mc", FileMode.Create)
             With sw51
@@ -2066,9 +2063,9 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
         Catch
         End Try
         Try
-            cuckoo = My.Resources.Reserve2
-            ReDim b(CInt(cuckoo.Length) - 1)
-            cuckoo.Read(b, 0, Int((cuckoo.Length)))
+            resourceStream = My.Resources.Reserve2
+            ReDim b(CInt(resourceStream.Length) - 1)
+            resourceStream.Read(b, 0, b.Length)
             Dim sw52 As FileStream = New FileStream( _
            CommonApplicationFolder & "\Tornenor\List\Reserve2.mc", FileMode.Create)
             With sw52
