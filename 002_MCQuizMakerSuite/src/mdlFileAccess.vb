@@ -104,16 +104,16 @@ Module mdlFileAccess
                 Dim pAbs As String
                 Dim pParent As String
                 pAbs = FSO.GetAbsolutePathName(.FileName)
-                pParent = CStr(FSO.GetParentFolderName(pAbs))
+                pParent = FSO.GetParentFolderName(pAbs)
                 ' This is a plain string comparison, so InitialFolder must be in the same form
                 ' GetParentFolderName returns: same case and no trailing backslash. For example
                 ' "C:\Quizzes\" never equals "C:\Quizzes", and the dialog would keep reopening.
                 If pParent = InitialFolder Then Exit Do
-                Dim KillQuiz As New MessageFormOK
-                Dim KillTest As String
-                KillTest = ResourcesManager.GetString("MessCatchAllSeven.Text")
-                KillQuiz.Label1.Text = KillTest
-                KillQuiz.ShowDialog()
+                Dim msg As New MessageFormOK
+                Dim msgText As String
+                msgText = ResourcesManager.GetString("MessCatchAllSeven.Text")
+                msg.Label1.Text = msgText
+                msg.ShowDialog()
             End With
             ' Reached only when the folder check failed. Every Exit Do leaves the loop before this
             ' line, so sfdFile is still set when it is read after the loop.
