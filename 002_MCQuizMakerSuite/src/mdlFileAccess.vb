@@ -348,9 +348,10 @@ Module mdlFileAccess
     End Function
     ''' <summary>
     ''' First-run setup. The existence of UserProjectsFolder is the only marker: if it exists, every
-    ''' image, sound, sample quiz, database and template copy is skipped by jumping to L0. The
-    ''' shared language folder under CommonApplicationFolder follows the same rule and is skipped
-    ''' via L1 when it exists. The function never sets a return value, so it always returns False.
+    ''' image, sound, sample quiz, database and template copy is skipped by jumping to
+    ''' SkipProjectFiles. The shared language folder under CommonApplicationFolder follows the same
+    ''' rule and is skipped via SkipLanguageFiles when it exists. The function never sets a return
+    ''' value, so it always returns False.
     ''' </summary>
     Public Function FirstorNewRun() As Boolean
         Dim FSO As New FileSystemObjectClass()
@@ -381,7 +382,7 @@ Module mdlFileAccess
                 FSO.CreateFolder(UserProjectsFolder & "\Resources\Temp")
                 FSO.CreateFolder(UserProjectsFolder & "\Templates")
             Else
-                GoTo L0
+                GoTo SkipProjectFiles
             End If
         Catch
             Try
@@ -396,7 +397,7 @@ Module mdlFileAccess
                     My.Computer.FileSystem.CreateDirectory(UserProjectsFolder & "\Resources\Temp")
                     My.Computer.FileSystem.CreateDirectory(UserProjectsFolder & "\Templates")
                 Else
-                    GoTo L0
+                    GoTo SkipProjectFiles
                 End If
             Catch
                 MsgBox("There has been a serious problem creating the files required by the Quiz Maker. Please check that you have the necessary user rights to run the program. You are recommended to contact support@quizmaker.example if the problem persists", MsgBoxStyle.Critical)
@@ -1080,7 +1081,7 @@ Module mdlFileAccess
         mSR10.Close()
         mSR10.Dispose()
 ' Jump target used when UserProjectsFolder already existed; everything above is skipped.
-L0:
+SkipProjectFiles:
 
         ' The language files are extracted only when the shared folder's top directory is missing.
         ' An existing install keeps its language files here; UpdateLanguageFiles is the path that
@@ -1099,7 +1100,7 @@ L0:
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\language\cs")
                 FSO.CreateFolder(CommonApplicationFolder & "\Tornenor\List")
             Else
-                GoTo L1
+                GoTo SkipLanguageFiles
             End If
         Catch
             Try
@@ -1116,7 +1117,7 @@ L0:
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\cs")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\List")
                 Else
-                    GoTo L1
+                    GoTo SkipLanguageFiles
                 End If
             Catch
                 MsgBox("There has been a serious problem creating the language files required by the Quiz Maker. Please check that you have the necessary user rights to run the program. You are recommended to contact support@quizmaker.example if the problem persists", MsgBoxStyle.Critical)
@@ -1309,7 +1310,7 @@ L0:
         Catch
         End Try
 ' Jump target used when the shared language folder already existed.
-L1:
+SkipLanguageFiles:
     End Function
     ''' <summary>
     ''' Deletes the file and then its whole parent folder with everything in it. Force is True, so
@@ -1868,7 +1869,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
             Else
                 ' Reached only if the folder still exists right after being deleted; extraction is
                 ' then skipped.
-                GoTo L0
+                GoTo SkipExtraction
             End If
         Catch
             Try
@@ -1885,7 +1886,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\language\cs")
                     My.Computer.FileSystem.CreateDirectory(CommonApplicationFolder & "\Tornenor\List")
                 Else
-                    GoTo L0
+                    GoTo SkipExtraction
                 End If
             Catch
                 MsgBox("There has been a serious problem creating the language files required by the Quiz Maker. Please check that you have the necessary user rights to run the program. You are recommended to contact support@quizmaker.example if the problem persists", MsgBoxStyle.Critical)
@@ -2076,7 +2077,7 @@ UserProjectsFolder & "\Resources\Images\bkground1.gif") Then
             sw52 = Nothing
         Catch
         End Try
-L0:
+SkipExtraction:
         Return False
 
     End Function
