@@ -156,12 +156,6 @@ Public Class LanguageOptions
     Private Sub ChangeInterface()
 
         Dim NewText As String = ""
-        Dim LangChoice, LangChoiceInterface, LangChoiceQuiz As String
-
-        LangChoice = GetLangChoice()
-
-        LangChoiceInterface = GetLangChoiceInterface()
-        LangChoiceQuiz = GetLangChoiceQuiz()
 
         NewText = InterfaceChange("LanguageOptionsButton1.Text", NewText)
         LanguageOptionsButton1.Text = NewText

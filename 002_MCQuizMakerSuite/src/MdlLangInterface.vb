@@ -11,10 +11,6 @@ Module MdlLangInterface
 	Public Function InterfaceChange(ByVal Control As String, ByVal NewText As String) As String
         ReadConfigValues()
 
-		LangChoice = LangChoice
-		LangChoiceInterface = LangChoiceInterface
-		LangChoiceQuiz = LangChoiceQuiz
-
 		LangChoice = LangChoiceInterface
         NewText = ResourcesManager.GetString(Control)
 
