@@ -261,7 +261,7 @@ Public Class FrmSound
     ''' Bound to Click, not CheckedChanged, so the Checked assignments in Load do not run this
     ''' handler or CheckIt. The other answer shows, and keeps, the sound the quiz has for it.
     ''' </summary>
-    Private Sub SoundRadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton1.Click
+    Private Sub SoundRadioButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton1.Click
         Dim fso As New Scripting.FileSystemObject
         CheckIt()
         ' CheckIt clears the choice when it refuses the file.
@@ -318,7 +318,7 @@ Public Class FrmSound
         fso = Nothing
     End Sub
 
-    Private Sub SoundRadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton2.Click
+    Private Sub SoundRadioButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton2.Click
         Dim fso As New Scripting.FileSystemObject
         CheckIt()
         If SoundRadioButton2.Checked = False Then Exit Sub
@@ -330,7 +330,7 @@ Public Class FrmSound
         fso = Nothing
     End Sub
 
-    Private Sub SoundRadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton3.Click
+    Private Sub SoundRadioButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton3.Click
         Dim fso As New Scripting.FileSystemObject
 
         CheckIt()
@@ -350,7 +350,7 @@ Public Class FrmSound
         Me.Close()
     End Sub
 
-    Private Sub SoundRadioButton1_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton1.CheckedChanged
+    Private Sub SoundRadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundRadioButton1.CheckedChanged
 
     End Sub
 End Class

@@ -6,7 +6,7 @@ Imports System.Globalization
 ''' </summary>
 Public Class LanguageOptions
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub LanguageOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ChangeInterface()
 
@@ -32,7 +32,7 @@ Public Class LanguageOptions
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton2.Click
+    Private Sub LanguageOptionsButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton2.Click
 
         Dim objLanguage As NewXMLReader
         Dim objFileSystemObject As New Scripting.FileSystemObject
@@ -87,12 +87,12 @@ Public Class LanguageOptions
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton1.Click
+    Private Sub LanguageOptionsButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton1.Click
         Me.Close()
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton3.Click
+    Private Sub LanguageOptionsButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton3.Click
 
 
         Dim NewCultures As CultureInfo()
@@ -124,7 +124,7 @@ Public Class LanguageOptions
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton4.Click
+    Private Sub LanguageOptionsButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageOptionsButton4.Click
 
         Dim NewCultures As CultureInfo()
         Dim Culture As CultureInfo
